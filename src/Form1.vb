@@ -180,7 +180,7 @@ Public Class Form1
         If (Success = False) Then
             Dim iErr As UInteger
             iErr = ErrHandling.GetLastError()
-            MessageBox.Show(CType(iErr, ErrCode).ToString() & vbLf & "Error QCode: 0x" & iErr.ToString("X"))
+            MessageBox.Show(CType(iErr, ErrCode).ToString() & vbLf & "Error Code: 0x" & iErr.ToString("X"))
             ' On this path the handle is closed here and the power-on read is skipped. The other
             ' path closes it after the read.
             UART.Close(mHandle)
