@@ -79,22 +79,15 @@ Public Class Form1Tests
         Assert.Equal("Read AO: 0", Box("txtRead").Text)
     End Sub
 
-    <Fact>
-    Public Sub WritePowerOn_ThenReadPowerOn_ShowsTheStoredValue()
-        Box("txtCurrentCH").Text = "2"
-        Box("txtValue").Text = "6.5"
-        Assert.Empty(Click("btnWritePower"))
-        Assert.Empty(Click("btnReadPower"))
-        Assert.Equal("Read PowerOn ValueAO: 6.5", Box("txtRead").Text)
-    End Sub
-
-    <Fact>
-    Public Sub WriteSafe_ThenReadSafe_ShowsTheStoredValue()
+    <Theory>
+    <InlineData("btnWritePower", "btnReadPower", "Read PowerOn ValueAO: ", "6.5")>
+    <InlineData("btnWriteSafe", "btnReadSafe", "Read Safe ValueAO: ", "4.5")>
+    Public Sub WritePowerOnOrSafe_ThenReadIt_ShowsTheStoredValue(write As String, read As String, label As String, value As String)
         Box("txtCurrentCH").Text = "3"
-        Box("txtValue").Text = "4.5"
-        Assert.Empty(Click("btnWriteSafe"))
-        Assert.Empty(Click("btnReadSafe"))
-        Assert.Equal("Read Safe ValueAO: 4.5", Box("txtRead").Text)
+        Box("txtValue").Text = value
+        Assert.Empty(Click(write))
+        Assert.Empty(Click(read))
+        Assert.Equal(label & value, Box("txtRead").Text)
     End Sub
 
     <Fact>
