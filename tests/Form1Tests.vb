@@ -107,6 +107,7 @@ Public Class Form1Tests
         Click("btnWriteSafe")
         Box("txtbWTDTimeout").Text = "10"
         Click("btnCfgWDT")
+        Click("btnRestWDT")
         Threading.Thread.Sleep(2500)
         Click("btnRead")
         Assert.Equal("Read AO: 1.5", Box("txtRead").Text)
