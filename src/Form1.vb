@@ -171,41 +171,41 @@ Public Class Form1
 
 
         mHandle = UART.Open("")
+        Try
+            ' SendCmdExt takes no slot argument, so the slot is selected before the raw command is
+            ' sent.
+            Sys.ChangeSlot(Convert.ToByte(cmbDOSlot.Text))
+            Success = UART.SendCmdExt(mHandle, MISC.AnsiString(i_cmd), 4, result, CType(result.Length, UInteger))
 
-        ' SendCmdExt takes no slot argument, so the slot is selected before the raw command is
-        ' sent.
-        Sys.ChangeSlot(Convert.ToByte(cmbDOSlot.Text))
-        Success = UART.SendCmdExt(mHandle, MISC.AnsiString(i_cmd), 4, result, CType(result.Length, UInteger))
-
-        If (Success = False) Then
-            Dim iErr As UInteger
-            iErr = ErrHandling.GetLastError()
-            MessageBox.Show(CType(iErr, ErrCode).ToString() & vbLf & "Error Code: 0x" & iErr.ToString("X"))
-            ' On this path the handle is closed here and the power-on read is skipped. The other
-            ' path closes it after the read.
-            UART.Close(mHandle)
-        Else
-            ' Characters 3 to 7 of the reply hold the module's model number. A match only warns;
-            ' the power-on read below still runs.
-            If (MISC.WideString(result).Substring(3, 5).Equals("87016")) Then
-                MessageBox.Show("The following modules do not support Read_AO_Power_On function" & _
-                                vbLf & vbCr & "I-87016(W)" & _
-                                vbLf & vbCr & vbLf & vbCr & _
-                                vbLf & vbCr & "Your module is I-" & MISC.WideString(result).Substring(3, 5))
-            End If
-            Call GetTxtValue()
-
-            Dim fVal As Single
-            fVal = 0
-            Success = PAC_IO.ReadModulePowerOnValueAO(mHandle, iSlot, iCurrentCh, iTotalCh, fVal)
             If (Success = False) Then
                 Dim iErr As UInteger
                 iErr = ErrHandling.GetLastError()
                 MessageBox.Show(CType(iErr, ErrCode).ToString() & vbLf & "Error Code: 0x" & iErr.ToString("X"))
+                ' On this path the power-on read is skipped.
+            Else
+                ' Characters 3 to 7 of the reply hold the module's model number. A match only warns;
+                ' the power-on read below still runs.
+                If (MISC.WideString(result).Substring(3, 5).Equals("87016")) Then
+                    MessageBox.Show("The following modules do not support Read_AO_Power_On function" & _
+                                    vbLf & vbCr & "I-87016(W)" & _
+                                    vbLf & vbCr & vbLf & vbCr & _
+                                    vbLf & vbCr & "Your module is I-" & MISC.WideString(result).Substring(3, 5))
+                End If
+                Call GetTxtValue()
+
+                Dim fVal As Single
+                fVal = 0
+                Success = PAC_IO.ReadModulePowerOnValueAO(mHandle, iSlot, iCurrentCh, iTotalCh, fVal)
+                If (Success = False) Then
+                    Dim iErr As UInteger
+                    iErr = ErrHandling.GetLastError()
+                    MessageBox.Show(CType(iErr, ErrCode).ToString() & vbLf & "Error Code: 0x" & iErr.ToString("X"))
+                End If
+                txtRead.Text = "Read PowerOn ValueAO: " & fVal.ToString()
             End If
+        Finally
             UART.Close(mHandle)
-            txtRead.Text = "Read PowerOn ValueAO: " & fVal.ToString()
-        End If
+        End Try
 
     End Sub
 

@@ -161,6 +161,15 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub ReadPowerOn_WithAnEmptyValueBox_ThrowsAndClosesThePortItOpened()
+        Dim openHandles = CType(GetType(UART).Assembly.GetType("PACNET.Rack").
+            GetField("OpenHandles", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), HashSet(Of IntPtr))
+        Box("txtValue").Text = ""
+        Assert.Throws(Of FormatException)(Sub() Click("btnReadPower"))
+        Assert.Empty(openHandles)
+    End Sub
+
+    <Fact>
     Public Sub EmptyValueBox_ThrowsBeforeAnyCall()
         Box("txtValue").Text = ""
         Assert.Throws(Of FormatException)(Sub() Click("btnWrite"))
