@@ -29,8 +29,8 @@ Partial Class Form1
         Me.btnCfgWDT = New System.Windows.Forms.Button()
         Me.btnRestWDT = New System.Windows.Forms.Button()
         Me.txtRead = New System.Windows.Forms.TextBox()
-        Me.labWTDTimeout = New System.Windows.Forms.Label()
-        Me.txtbWTDTimeout = New System.Windows.Forms.TextBox()
+        Me.labWDTTimeout = New System.Windows.Forms.Label()
+        Me.txtbWDTTimeout = New System.Windows.Forms.TextBox()
         Me.btnRefreshWDT = New System.Windows.Forms.Button()
         Me.btnRead = New System.Windows.Forms.Button()
         Me.btnClear = New System.Windows.Forms.Button()
@@ -122,20 +122,20 @@ Partial Class Form1
         Me.txtRead.Size = New System.Drawing.Size(246, 37)
         Me.txtRead.TabIndex = 94
         '
-        'labWTDTimeout
+        'labWDTTimeout
         '
-        Me.labWTDTimeout.Location = New System.Drawing.Point(10, 323)
-        Me.labWTDTimeout.Name = "labWTDTimeout"
-        Me.labWTDTimeout.Size = New System.Drawing.Size(125, 25)
-        Me.labWTDTimeout.Text = "WTDTimeout (0.1s)"
+        Me.labWDTTimeout.Location = New System.Drawing.Point(10, 323)
+        Me.labWDTTimeout.Name = "labWDTTimeout"
+        Me.labWDTTimeout.Size = New System.Drawing.Size(125, 25)
+        Me.labWDTTimeout.Text = "WTDTimeout (0.1s)"
         '
-        'txtbWTDTimeout
+        'txtbWDTTimeout
         '
-        Me.txtbWTDTimeout.Location = New System.Drawing.Point(138, 322)
-        Me.txtbWTDTimeout.Name = "txtbWTDTimeout"
-        Me.txtbWTDTimeout.Size = New System.Drawing.Size(113, 23)
-        Me.txtbWTDTimeout.TabIndex = 93
-        Me.txtbWTDTimeout.Text = "50"
+        Me.txtbWDTTimeout.Location = New System.Drawing.Point(138, 322)
+        Me.txtbWDTTimeout.Name = "txtbWDTTimeout"
+        Me.txtbWDTTimeout.Size = New System.Drawing.Size(113, 23)
+        Me.txtbWDTTimeout.TabIndex = 93
+        Me.txtbWDTTimeout.Text = "50"
         '
         'btnRefreshWDT
         '
@@ -237,8 +237,8 @@ Partial Class Form1
         Me.Controls.Add(Me.btnCfgWDT)
         Me.Controls.Add(Me.btnRestWDT)
         Me.Controls.Add(Me.txtRead)
-        Me.Controls.Add(Me.labWTDTimeout)
-        Me.Controls.Add(Me.txtbWTDTimeout)
+        Me.Controls.Add(Me.labWDTTimeout)
+        Me.Controls.Add(Me.txtbWDTTimeout)
         Me.Controls.Add(Me.btnRefreshWDT)
         Me.Controls.Add(Me.btnRead)
         Me.Controls.Add(Me.btnClear)
@@ -264,8 +264,8 @@ Partial Class Form1
     Private WithEvents btnCfgWDT As System.Windows.Forms.Button
     Private WithEvents btnRestWDT As System.Windows.Forms.Button
     Private WithEvents txtRead As System.Windows.Forms.TextBox
-    Private WithEvents labWTDTimeout As System.Windows.Forms.Label
-    Private WithEvents txtbWTDTimeout As System.Windows.Forms.TextBox
+    Private WithEvents labWDTTimeout As System.Windows.Forms.Label
+    Private WithEvents txtbWDTTimeout As System.Windows.Forms.TextBox
     Private WithEvents btnRefreshWDT As System.Windows.Forms.Button
     Private WithEvents btnRead As System.Windows.Forms.Button
     Private WithEvents btnClear As System.Windows.Forms.Button

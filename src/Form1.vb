@@ -82,7 +82,7 @@ Public Class Form1
 
         ' Units are 0.1 s, per the label, so the default 50 means 5.0 s. Text that is not numeric
         ' throws before the port is opened.
-        WDTTimeout = Convert.ToInt32(txtbWTDTimeout.Text)
+        WDTTimeout = Convert.ToInt32(txtbWDTTimeout.Text)
 
 
         mHandle = UART.Open("")
@@ -120,7 +120,7 @@ Public Class Form1
 
         ' Only the timeout is shown; the flag and the last value read back are dropped. If the
         ' call fails, the box shows 0.
-        txtbWTDTimeout.Text = WDTTimeout.ToString
+        txtbWDTTimeout.Text = WDTTimeout.ToString
     End Sub
 
     Private Sub btnRestWDT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _

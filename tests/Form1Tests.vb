@@ -49,7 +49,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub Start_SelectsSlot3WithTheDefaultBoxes()
         Assert.Equal({"3", "4", "0", "1.23", "50"},
-                     {Box("cmbDOSlot").Text, Box("txtTotalCH").Text, Box("txtCurrentCH").Text, Box("txtValue").Text, Box("txtbWTDTimeout").Text})
+                     {Box("cmbDOSlot").Text, Box("txtTotalCH").Text, Box("txtCurrentCH").Text, Box("txtValue").Text, Box("txtbWDTTimeout").Text})
     End Sub
 
     <Fact>
@@ -93,11 +93,11 @@ Public Class Form1Tests
     <Fact>
     Public Sub ConfigWDT_ThenGetWDTConfig_ShowsTheConfiguredTimeout()
         Box("cmbDOSlot").Text = "0"
-        Box("txtbWTDTimeout").Text = "30"
+        Box("txtbWDTTimeout").Text = "30"
         Assert.Empty(Click("btnCfgWDT"))
-        Box("txtbWTDTimeout").Text = "0"
+        Box("txtbWDTTimeout").Text = "0"
         Assert.Empty(Click("btnGetWDT"))
-        Assert.Equal("30", Box("txtbWTDTimeout").Text)
+        Assert.Equal("30", Box("txtbWDTTimeout").Text)
     End Sub
 
     <Fact>
@@ -105,7 +105,7 @@ Public Class Form1Tests
         Box("cmbDOSlot").Text = "0"
         Box("txtValue").Text = "1.5"
         Click("btnWriteSafe")
-        Box("txtbWTDTimeout").Text = "10"
+        Box("txtbWDTTimeout").Text = "10"
         Click("btnCfgWDT")
         Click("btnRestWDT")
         Threading.Thread.Sleep(2500)
@@ -122,7 +122,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub RefreshWDT_WithinTheTimeout_KeepsTheModuleFromTimingOut()
         Box("cmbDOSlot").Text = "1"
-        Box("txtbWTDTimeout").Text = "30"
+        Box("txtbWDTTimeout").Text = "30"
         Click("btnCfgWDT")
         Click("btnRestWDT")
         Threading.Thread.Sleep(1800)
