@@ -27,7 +27,7 @@ Partial Class Form1
         Me.label4 = New System.Windows.Forms.Label()
         Me.btnGetWDT = New System.Windows.Forms.Button()
         Me.btnCfgWDT = New System.Windows.Forms.Button()
-        Me.btnRestWDT = New System.Windows.Forms.Button()
+        Me.btnResetWDT = New System.Windows.Forms.Button()
         Me.txtRead = New System.Windows.Forms.TextBox()
         Me.labWDTTimeout = New System.Windows.Forms.Label()
         Me.txtbWDTTimeout = New System.Windows.Forms.TextBox()
@@ -106,13 +106,13 @@ Partial Class Form1
         Me.btnCfgWDT.TabIndex = 96
         Me.btnCfgWDT.Text = "Config WDT"
         '
-        'btnRestWDT
+        'btnResetWDT
         '
-        Me.btnRestWDT.Location = New System.Drawing.Point(10, 423)
-        Me.btnRestWDT.Name = "btnRestWDT"
-        Me.btnRestWDT.Size = New System.Drawing.Size(118, 37)
-        Me.btnRestWDT.TabIndex = 95
-        Me.btnRestWDT.Text = "Reset WDT"
+        Me.btnResetWDT.Location = New System.Drawing.Point(10, 423)
+        Me.btnResetWDT.Name = "btnResetWDT"
+        Me.btnResetWDT.Size = New System.Drawing.Size(118, 37)
+        Me.btnResetWDT.TabIndex = 95
+        Me.btnResetWDT.Text = "Reset WDT"
         '
         'txtRead
         '
@@ -235,7 +235,7 @@ Partial Class Form1
         Me.Controls.Add(Me.label4)
         Me.Controls.Add(Me.btnGetWDT)
         Me.Controls.Add(Me.btnCfgWDT)
-        Me.Controls.Add(Me.btnRestWDT)
+        Me.Controls.Add(Me.btnResetWDT)
         Me.Controls.Add(Me.txtRead)
         Me.Controls.Add(Me.labWDTTimeout)
         Me.Controls.Add(Me.txtbWDTTimeout)
@@ -262,7 +262,7 @@ Partial Class Form1
     Private WithEvents label4 As System.Windows.Forms.Label
     Private WithEvents btnGetWDT As System.Windows.Forms.Button
     Private WithEvents btnCfgWDT As System.Windows.Forms.Button
-    Private WithEvents btnRestWDT As System.Windows.Forms.Button
+    Private WithEvents btnResetWDT As System.Windows.Forms.Button
     Private WithEvents txtRead As System.Windows.Forms.TextBox
     Private WithEvents labWDTTimeout As System.Windows.Forms.Label
     Private WithEvents txtbWDTTimeout As System.Windows.Forms.TextBox

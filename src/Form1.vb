@@ -123,8 +123,8 @@ Public Class Form1
         txtbWDTTimeout.Text = WDTTimeout.ToString
     End Sub
 
-    Private Sub btnRestWDT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
-         btnRestWDT.Click
+    Private Sub btnResetWDT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+         btnResetWDT.Click
 
 
         Call GetTxtValue()

@@ -107,13 +107,13 @@ Public Class Form1Tests
         Click("btnWriteSafe")
         Box("txtbWDTTimeout").Text = "10"
         Click("btnCfgWDT")
-        Click("btnRestWDT")
+        Click("btnResetWDT")
         Threading.Thread.Sleep(2500)
         Click("btnRead")
         Assert.Equal("Read AO: 1.5", Box("txtRead").Text)
         Box("txtValue").Text = "2"
         Assert.Equal({ErrorText(ErrCode.OutputRefusedAfterWatchdogTimeout)}, Click("btnWrite"))
-        Assert.Empty(Click("btnRestWDT"))
+        Assert.Empty(Click("btnResetWDT"))
         Assert.Empty(Click("btnWrite"))
         Click("btnRead")
         Assert.Equal("Read AO: 2", Box("txtRead").Text)
@@ -124,7 +124,7 @@ Public Class Form1Tests
         Box("cmbDOSlot").Text = "1"
         Box("txtbWDTTimeout").Text = "30"
         Click("btnCfgWDT")
-        Click("btnRestWDT")
+        Click("btnResetWDT")
         Threading.Thread.Sleep(1800)
         Assert.Empty(Click("btnRefreshWDT"))
         Threading.Thread.Sleep(1800)
