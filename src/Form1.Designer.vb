@@ -37,7 +37,7 @@ Partial Class Form1
         Me.btnWrite = New System.Windows.Forms.Button()
         Me.txtValue = New System.Windows.Forms.TextBox()
         Me.txtTotalCH = New System.Windows.Forms.TextBox()
-        Me.cmbDOSlot = New System.Windows.Forms.ComboBox()
+        Me.cmbSlot = New System.Windows.Forms.ComboBox()
         Me.label3 = New System.Windows.Forms.Label()
         Me.label2 = New System.Windows.Forms.Label()
         Me.label1 = New System.Windows.Forms.Label()
@@ -185,20 +185,20 @@ Partial Class Form1
         Me.txtTotalCH.TabIndex = 87
         Me.txtTotalCH.Text = "4"
         '
-        'cmbDOSlot
+        'cmbSlot
         '
-        Me.cmbDOSlot.Items.Add("0")
-        Me.cmbDOSlot.Items.Add("1")
-        Me.cmbDOSlot.Items.Add("2")
-        Me.cmbDOSlot.Items.Add("3")
-        Me.cmbDOSlot.Items.Add("4")
-        Me.cmbDOSlot.Items.Add("5")
-        Me.cmbDOSlot.Items.Add("6")
-        Me.cmbDOSlot.Items.Add("7")
-        Me.cmbDOSlot.Location = New System.Drawing.Point(138, 11)
-        Me.cmbDOSlot.Name = "cmbDOSlot"
-        Me.cmbDOSlot.Size = New System.Drawing.Size(118, 23)
-        Me.cmbDOSlot.TabIndex = 86
+        Me.cmbSlot.Items.Add("0")
+        Me.cmbSlot.Items.Add("1")
+        Me.cmbSlot.Items.Add("2")
+        Me.cmbSlot.Items.Add("3")
+        Me.cmbSlot.Items.Add("4")
+        Me.cmbSlot.Items.Add("5")
+        Me.cmbSlot.Items.Add("6")
+        Me.cmbSlot.Items.Add("7")
+        Me.cmbSlot.Location = New System.Drawing.Point(138, 11)
+        Me.cmbSlot.Name = "cmbSlot"
+        Me.cmbSlot.Size = New System.Drawing.Size(118, 23)
+        Me.cmbSlot.TabIndex = 86
         '
         'label3
         '
@@ -245,7 +245,7 @@ Partial Class Form1
         Me.Controls.Add(Me.btnWrite)
         Me.Controls.Add(Me.txtValue)
         Me.Controls.Add(Me.txtTotalCH)
-        Me.Controls.Add(Me.cmbDOSlot)
+        Me.Controls.Add(Me.cmbSlot)
         Me.Controls.Add(Me.label3)
         Me.Controls.Add(Me.label2)
         Me.Controls.Add(Me.label1)
@@ -272,7 +272,7 @@ Partial Class Form1
     Private WithEvents btnWrite As System.Windows.Forms.Button
     Private WithEvents txtValue As System.Windows.Forms.TextBox
     Private WithEvents txtTotalCH As System.Windows.Forms.TextBox
-    Private WithEvents cmbDOSlot As System.Windows.Forms.ComboBox
+    Private WithEvents cmbSlot As System.Windows.Forms.ComboBox
     Private WithEvents label3 As System.Windows.Forms.Label
     Private WithEvents label2 As System.Windows.Forms.Label
     Private WithEvents label1 As System.Windows.Forms.Label

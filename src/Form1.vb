@@ -174,7 +174,7 @@ Public Class Form1
         Try
             ' SendCmdExt takes no slot argument, so the slot is selected before the raw command is
             ' sent.
-            Sys.ChangeSlot(Convert.ToByte(cmbDOSlot.Text))
+            Sys.ChangeSlot(Convert.ToByte(cmbSlot.Text))
             Success = UART.SendCmdExt(mHandle, MISC.AnsiString(i_cmd), 4, result, CType(result.Length, UInteger))
 
             If (Success = False) Then
@@ -264,7 +264,7 @@ Public Class Form1
     ''' </summary>
     Private Sub GetTxtValue()
 
-        iSlot = Convert.ToInt32(cmbDOSlot.Text)
+        iSlot = Convert.ToInt32(cmbSlot.Text)
         iCurrentCh = Convert.ToInt32(txtCurrentCH.Text)
         iTotalCh = Convert.ToInt32(txtTotalCH.Text)
         fValue = Convert.ToSingle(txtValue.Text)
@@ -274,6 +274,6 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Index 3 selects the item "3" from the list 0 to 7.
-        cmbDOSlot.SelectedIndex = 3
+        cmbSlot.SelectedIndex = 3
     End Sub
 End Class

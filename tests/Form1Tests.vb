@@ -49,7 +49,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub Start_SelectsSlot3WithTheDefaultBoxes()
         Assert.Equal({"3", "4", "0", "1.23", "50"},
-                     {Box("cmbDOSlot").Text, Box("txtTotalCH").Text, Box("txtCurrentCH").Text, Box("txtValue").Text, Box("txtbWDTTimeout").Text})
+                     {Box("cmbSlot").Text, Box("txtTotalCH").Text, Box("txtCurrentCH").Text, Box("txtValue").Text, Box("txtbWDTTimeout").Text})
     End Sub
 
     <Fact>
@@ -92,7 +92,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ConfigWDT_ThenGetWDTConfig_ShowsTheConfiguredTimeout()
-        Box("cmbDOSlot").Text = "0"
+        Box("cmbSlot").Text = "0"
         Box("txtbWDTTimeout").Text = "30"
         Assert.Empty(Click("btnCfgWDT"))
         Box("txtbWDTTimeout").Text = "0"
@@ -102,7 +102,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub WatchdogTimeout_SetsTheSafeValueAndRefusesWritesUntilResetWDT()
-        Box("cmbDOSlot").Text = "0"
+        Box("cmbSlot").Text = "0"
         Box("txtValue").Text = "1.5"
         Click("btnWriteSafe")
         Box("txtbWDTTimeout").Text = "10"
@@ -121,7 +121,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub RefreshWDT_WithinTheTimeout_KeepsTheModuleFromTimingOut()
-        Box("cmbDOSlot").Text = "1"
+        Box("cmbSlot").Text = "1"
         Box("txtbWDTTimeout").Text = "30"
         Click("btnCfgWDT")
         Click("btnResetWDT")
@@ -136,7 +136,7 @@ Public Class Form1Tests
     <InlineData("3", "4", "8", "1", ErrCode.ChannelOutOfRange)>
     <InlineData("3", "0", "4", "25", ErrCode.ValueOutOfRange)>
     Public Sub WriteAO_Failing_ShowsTheErrorNameAndHexCode(slot As String, channel As String, total As String, value As String, expected As ErrCode)
-        Box("cmbDOSlot").Text = slot
+        Box("cmbSlot").Text = slot
         Box("txtCurrentCH").Text = channel
         Box("txtTotalCH").Text = total
         Box("txtValue").Text = value
@@ -146,7 +146,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ReadPowerOn_OnTheI87016_WarnsThenShowsTheUnsupportedError()
-        Box("cmbDOSlot").Text = "1"
+        Box("cmbSlot").Text = "1"
         Dim texts = Click("btnReadPower")
         Assert.Equal(2, texts.Count)
         Assert.EndsWith("Your module is I-87016", texts(0))
@@ -156,7 +156,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ReadPowerOn_OnAnEmptySlot_ShowsTheNameCommandsError()
-        Box("cmbDOSlot").Text = "6"
+        Box("cmbSlot").Text = "6"
         Assert.Equal({ErrorText(ErrCode.NoAnswer)}, Click("btnReadPower"))
     End Sub
 
