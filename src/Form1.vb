@@ -158,7 +158,7 @@ Public Class Form1
         btnReadPower.Click
 
 
-        Dim i_cmd As String
+        Dim cmd As String
 
         Dim mHandle As IntPtr
         Dim Success As Boolean
@@ -167,7 +167,7 @@ Public Class Form1
         ' Reply buffer of 60 bytes. Its full length is passed as the receive size.
         result = New Byte(59) {}
 
-        i_cmd = "$00M"
+        cmd = "$00M"
 
 
         mHandle = UART.Open("")
@@ -175,7 +175,7 @@ Public Class Form1
             ' SendCmdExt takes no slot argument, so the slot is selected before the raw command is
             ' sent.
             Sys.ChangeSlot(Convert.ToByte(cmbSlot.Text))
-            Success = UART.SendCmdExt(mHandle, MISC.AnsiString(i_cmd), 4, result, CType(result.Length, UInteger))
+            Success = UART.SendCmdExt(mHandle, MISC.AnsiString(cmd), 4, result, CType(result.Length, UInteger))
 
             If (Success = False) Then
                 Dim iErr As UInteger
